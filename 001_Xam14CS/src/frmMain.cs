@@ -12,6 +12,233 @@ namespace Xam14C_S
 {
     public partial class frmMain : System.Windows.Forms.Form
     {
+        // 検索ツリーの表示（モード名の後に語句、"]" で閉じる）
+        private const string STR_TREEFREEMEMO = "メモ[";
+        private const string STR_TREEFREEDAIGAKU = "大学・学部[";
+        private const string STR_TREEFREEMONDAI = "問題文[";
+        private const string STR_TREEFREEBUNRUI = "分類名[";
+
+        // 検索ツリーの色（検索成功の回数で順に使う）
+        private static readonly System.Drawing.Color[] pv_arrTreeColor = { System.Drawing.Color.Blue, System.Drawing.Color.Green, System.Drawing.Color.Red, System.Drawing.Color.Purple, System.Drawing.Color.Brown };
+        private System.Drawing.Color pv_colorSearchTree;
+
+        // 現在の検索条件（検索ツリー全体）
+        private string pv_sNowJK = "";
+
+        public frmMain()
+        {
+            InitializeComponent();
+        }
+
+        //===================================================
+        // フォーカスをダミーに移す
+        //===================================================
+        private void DelFocus()
+        {
+            this.ActiveControl = txtDummy;
+        }
+
+        //===================================================
+        // グリッドの選択行
+        //===================================================
+        private int GetSelectedLine_dbResult(ref clsDataGridEx grid)
+        {
+            return grid.CurrentRowIndex;
+        }
+
+        //===================================================
+        // 検索結果件数の表示、先頭行を選択
+        //===================================================
+        private void ShowRecords()
+        {
+            DataSet oDataSet = dgResult.DataSource as DataSet;
+            int iRecords = 0;
+
+            if (oDataSet != null)
+            {
+                iRecords = oDataSet.Tables[dgResult.DataMember].Rows.Count;
+            }
+            dgResult.CaptionText = "検索結果：" + Conversions.ToString(iRecords) + "件";
+            if (iRecords > 0)
+            {
+                dgResult.CurrentRowIndex = 0;
+                dgResult.Select(0);
+            }
+        }
+
+        //===================================================
+        // 検索ツリーに同じ項目があれば一番上へ移す
+        //
+        // 戻値：あれば true
+        //===================================================
+        private bool IsExistSearchTree(string sTreeWord)
+        {
+            foreach (TreeNode node in tvSearch.Nodes)
+            {
+                if (Operators.CompareString(node.Text, sTreeWord, false) == 0)
+                {
+                    node.Remove();
+                    tvSearch.Nodes.Insert(0, node);
+                    return true;
+                }
+            }
+            return false;
+        }
+
+        //===================================================
+        // 検索ツリーの一番上に追加
+        //===================================================
+        private void AddSearchTree(string sTreeWord)
+        {
+            TreeNode node = new TreeNode(sTreeWord);
+            node.ForeColor = pv_colorSearchTree;
+            tvSearch.Nodes.Insert(0, node);
+        }
+
+        //===================================================
+        // 検索ツリーの色を検索番号で決める
+        //===================================================
+        private void SetColorSearchTree(int iIndex)
+        {
+            pv_colorSearchTree = pv_arrTreeColor[iIndex % pv_arrTreeColor.Length];
+        }
+
+        //===================================================
+        // 検索ツリーの全項目
+        //===================================================
+        private string GetSearchTreeJK()
+        {
+            string sJK = "";
+
+            foreach (TreeNode node in tvSearch.Nodes)
+            {
+                sJK = sJK + node.Text;
+            }
+            return sJK;
+        }
+
+        //===================================================
+        // キーワード履歴に追加（KeyID は最大値＋１）
+        //===================================================
+        private void Set_KeyIndex(ref string sErrMsg)
+        {
+            var oConn = new OleDbConnection(mdlCommon.CreateDBConnStr());
+
+            try
+            {
+                var oCommand = new OleDbCommand("SELECT MAX(KeyID) FROM KeyIndex", oConn);
+                object oMaxID = oCommand.ExecuteScalar();
+                oCommand = new OleDbCommand("INSERT INTO KeyIndex (KeyID, KeyWord, [Date]) VALUES (?, ?, ?)", oConn);
+                oCommand.Parameters.AddWithValue("@KeyID", (oMaxID is DBNull ? 0 : Conversions.ToInteger(oMaxID)) + 1);
+                oCommand.Parameters.AddWithValue("@KeyWord", Strings.Trim(cboFreeWord.Text));
+                oCommand.Parameters.AddWithValue("@Date", DateTime.Now);
+                oCommand.ExecuteNonQuery();
+                oConn.Close();
+                sErrMsg = "";
+            }
+            catch (Exception ex)
+            {
+                ProjectData.SetProjectError(ex);
+
+                oConn.Close();
+                sErrMsg = Conversions.ToString(Information.Err().Number) + ":" + Information.Err().Description;
+                ProjectData.ClearProjectError();
+            }
+        }
+
+        //===================================================
+        // キーワード履歴の日付を更新
+        //===================================================
+        private void Set_KeyDate(ref string sErrMsg)
+        {
+            var oConn = new OleDbConnection(mdlCommon.CreateDBConnStr());
+
+            try
+            {
+                var oCommand = new OleDbCommand("UPDATE KeyIndex SET [Date]=? WHERE KeyWord=?", oConn);
+                oCommand.Parameters.AddWithValue("@Date", DateTime.Now);
+                oCommand.Parameters.AddWithValue("@KeyWord", Strings.Trim(cboFreeWord.Text));
+                oCommand.ExecuteNonQuery();
+                oConn.Close();
+                sErrMsg = "";
+            }
+            catch (Exception ex)
+            {
+                ProjectData.SetProjectError(ex);
+
+                oConn.Close();
+                sErrMsg = Conversions.ToString(Information.Err().Number) + ":" + Information.Err().Description;
+                ProjectData.ClearProjectError();
+            }
+        }
+
+        //===================================================
+        // キーワード履歴を新しい２０件だけ残す
+        //
+        // 引数：sDatabasePath → データベースのパス
+        // 戻値：エラーメッセージ（正常時は空文字）
+        //===================================================
+        private string Del_KeyIndex(ref string sDatabasePath)
+        {
+            var oConn = new OleDbConnection(mdlCommon.CreateDBConnStr());
+            var oDataSet = new DataSet("DS_KEY");
+            string sErrMsg = "";
+
+            sDatabasePath = mdlCommon.GetDBPath();
+            try
+            {
+                var oAdapter = new OleDbDataAdapter("SELECT KeyID FROM KeyIndex ORDER BY [Date] DESC, KeyID DESC", oConn);
+                oAdapter.Fill(oDataSet, "t_KeyIndex");
+                DataTable oTable = oDataSet.Tables["t_KeyIndex"];
+                for (int index = 20; index < oTable.Rows.Count; index = index + 1)
+                {
+                    var oCommand = new OleDbCommand("DELETE FROM KeyIndex WHERE KeyID=?", oConn);
+                    oCommand.Parameters.AddWithValue("@KeyID", oTable.Rows[index][0]);
+                    oCommand.ExecuteNonQuery();
+                }
+                oConn.Close();
+            }
+            catch (Exception ex)
+            {
+                ProjectData.SetProjectError(ex);
+
+                oConn.Close();
+                sErrMsg = Conversions.ToString(Information.Err().Number) + ":" + Information.Err().Description;
+                ProjectData.ClearProjectError();
+            }
+            return sErrMsg;
+        }
+
+        //===================================================
+        // キーワード履歴を cboFreeWord の一覧に入れる（新しい順、入力中の語句はそのまま）
+        //===================================================
+        private void SetKeyWord()
+        {
+            var oConn = new OleDbConnection(mdlCommon.CreateDBConnStr());
+            var oDataSet = new DataSet("DS_KEY");
+            string sFreeWord = cboFreeWord.Text;
+
+            try
+            {
+                var oAdapter = new OleDbDataAdapter("SELECT KeyWord FROM KeyIndex ORDER BY [Date] DESC, KeyID DESC", oConn);
+                oAdapter.Fill(oDataSet, "t_KeyIndex");
+                oConn.Close();
+                cboFreeWord.Items.Clear();
+                foreach (DataRow dr in oDataSet.Tables["t_KeyIndex"].Rows)
+                {
+                    cboFreeWord.Items.Add(Conversions.ToString(dr[0]));
+                }
+                cboFreeWord.Text = sFreeWord;
+            }
+            catch (Exception ex)
+            {
+                ProjectData.SetProjectError(ex);
+
+                oConn.Close();
+                MessageBox.Show("(SetKeyWord)エラー番号：" + Conversions.ToString(Information.Err().Number) + "\r\n" + Information.Err().Description, "エラー");
+                ProjectData.ClearProjectError();
+            }
+        }
 
         /// <summary>
         /// Collects full paths of the nodes one or two levels below node into sFullPath. iLebel 1
@@ -242,7 +469,7 @@ namespace Xam14C_S
                     // ExistName, ExistName, NanidoName, KaihouName, DaimonID, CommonNo,
                     // NyushiInfo. Adding or reordering selected columns shifts these indexes.
                     strctHis.sHenshu = Conversions.ToString(Operators.ConcatenateObject(dr[9], ""));
-                    strctHis.sKaitou = Conversions.ToString(Operators.ConcatenateObject(dr[pv_ciColumnDaimonID], ""));
+                    strctHis.sKaitou = Conversions.ToString(Operators.ConcatenateObject(dr[10], ""));
                     strctHis.sNannido = Conversions.ToString(Operators.ConcatenateObject(dr[11], ""));
                     strctHis.sHoshiki = Conversions.ToString(Operators.ConcatenateObject(dr[12], ""));
                     // A DBNull DaimonID becomes "" and fails the integer conversion, which falls

@@ -1,4 +1,4 @@
-' 試験用の補助：Mono のレジストリー（マシン・ユーザー）を試験専用のフォルダーに向け、
+' 試験用の補助：Mono のマシン側レジストリーを試験専用のフォルダーに向け、
 ' モーダルのメッセージボックスを閉じてその表題を記録する。
 Friend Module TestRegistry
 
@@ -17,7 +17,6 @@ Friend Module TestRegistry
     Private Function CreateRoot() As String
         Dim sPath As String = System.IO.Path.Combine(System.IO.Path.GetTempPath(), "XamMenu2014.Tests." & Guid.NewGuid().ToString("N"))
         Environment.SetEnvironmentVariable("MONO_REGISTRY_PATH", System.IO.Path.Combine(sPath, "machine"))
-        Environment.SetEnvironmentVariable("HOME", System.IO.Path.Combine(sPath, "home"))
         Return sPath
     End Function
 

@@ -1,0 +1,7 @@
+namespace DataGridExLib
+{
+    // 検索結果のグリッド（DataGrid のメンバーだけを使う）
+    public class clsDataGridEx : System.Windows.Forms.DataGrid
+    {
+    }
+}
