@@ -415,7 +415,7 @@ Public Class frmMenu
                 ' Builds the launcher path from the install folder, the year and the subject code.
                 ' A trailing backslash is not doubled: "C:\Xam\Math" and "C:\Xam\Math\" both give
                 ' "C:\Xam\Math\Xam14M_S.exe".
-                DummyProcess.Start(typSubject(iSubject).sInstallDir & IIf(Microsoft.VisualBasic.Right(typSubject(iSubject).sInstallDir, 1) = "\", "", "\") & "Xam" & XAM_YEAR & typSubject(iSubject).sSubjectCode & "_S.exe")
+                DummyProcess.Start(typSubject(iSubject).sInstallDir & If(Microsoft.VisualBasic.Right(typSubject(iSubject).sInstallDir, 1) = "\", "", "\") & "Xam" & XAM_YEAR & typSubject(iSubject).sSubjectCode & "_S.exe")
 
                 ' After a successful start the menu closes and End stops the process at once.
                 Me.Close()
