@@ -9,7 +9,7 @@ using Mono.Data.Sqlite;
 
 namespace System.Data.OleDb
 {
-    public sealed class OleDbConnection : IDisposable
+    public sealed class OleDbConnection
     {
         internal readonly SqliteConnection pv_oConn = new SqliteConnection();
         private string pv_sConnectionString = "";
@@ -43,11 +43,6 @@ namespace System.Data.OleDb
         public void Close()
         {
             pv_oConn.Close();
-        }
-
-        public void Dispose()
-        {
-            pv_oConn.Dispose();
         }
     }
 
