@@ -53,7 +53,7 @@ namespace Xam14C_S
         //===================================================
         public static string GetDBPath()
         {
-            return AppDomain.CurrentDomain.BaseDirectory + "Xam14C.mdb";
+            return Application.StartupPath + "\\Xam14C.mdb";
         }
 
         //===================================================
@@ -71,7 +71,7 @@ namespace Xam14C_S
         {
             try
             {
-                using (var player = new SoundPlayer(AppDomain.CurrentDomain.BaseDirectory + sFile))
+                using (var player = new SoundPlayer(Application.StartupPath + "\\" + sFile))
                 {
                     player.Play();
                 }
