@@ -126,6 +126,7 @@ namespace Xam14C_S
 
             try
             {
+                oConn.Open();
                 var oCommand = new OleDbCommand("SELECT MAX(KeyID) FROM KeyIndex", oConn);
                 object oMaxID = oCommand.ExecuteScalar();
                 oCommand = new OleDbCommand("INSERT INTO KeyIndex (KeyID, KeyWord, [Date]) VALUES (?, ?, ?)", oConn);
@@ -155,6 +156,7 @@ namespace Xam14C_S
 
             try
             {
+                oConn.Open();
                 var oCommand = new OleDbCommand("UPDATE KeyIndex SET [Date]=? WHERE KeyWord=?", oConn);
                 oCommand.Parameters.AddWithValue("@Date", DateTime.Now);
                 oCommand.Parameters.AddWithValue("@KeyWord", Strings.Trim(cboFreeWord.Text));
@@ -187,6 +189,7 @@ namespace Xam14C_S
             sDatabasePath = mdlCommon.GetDBPath();
             try
             {
+                oConn.Open();
                 var oAdapter = new OleDbDataAdapter("SELECT KeyID FROM KeyIndex ORDER BY [Date] DESC, KeyID DESC", oConn);
                 oAdapter.Fill(oDataSet, "t_KeyIndex");
                 DataTable oTable = oDataSet.Tables["t_KeyIndex"];

@@ -60,7 +60,7 @@ namespace System.Data.OleDb
     public sealed class OleDbCommand
     {
         private readonly string pv_sSql;
-        private readonly OleDbConnection pv_oConn;
+        internal readonly OleDbConnection pv_oConn;
         public readonly OleDbParameterCollection Parameters = new OleDbParameterCollection();
 
         public OleDbCommand(string sSql, OleDbConnection oConn)
@@ -85,13 +85,9 @@ namespace System.Data.OleDb
             }
         }
 
-        // 接続を開き、ビュー名を FROM 句に置き換えた SQLite のコマンドを作る
+        // ビュー名を FROM 句に置き換えた SQLite のコマンドを作る（接続は開いていること）
         internal SqliteCommand CreateSqliteCommand()
         {
-            if (pv_oConn.pv_oConn.State != ConnectionState.Open)
-            {
-                pv_oConn.Open();
-            }
             string sSql = pv_sSql;
             using (SqliteCommand cmdView = new SqliteCommand("SELECT name, sql FROM sqlite_master WHERE type = 'view'", pv_oConn.pv_oConn))
             using (SqliteDataReader reader = cmdView.ExecuteReader())
@@ -121,12 +117,28 @@ namespace System.Data.OleDb
             SelectCommand = new OleDbCommand(sSql, oConn);
         }
 
+        // データアダプターと同じく、閉じている接続は Fill の間だけ開く
         public int Fill(DataSet oDataSet, string sTableName)
         {
-            using (SqliteCommand cmd = SelectCommand.CreateSqliteCommand())
-            using (SqliteDataAdapter oAdapter = new SqliteDataAdapter(cmd))
+            bool bClosed = SelectCommand.pv_oConn.pv_oConn.State != ConnectionState.Open;
+            if (bClosed)
             {
-                return oAdapter.Fill(oDataSet, sTableName);
+                SelectCommand.pv_oConn.Open();
+            }
+            try
+            {
+                using (SqliteCommand cmd = SelectCommand.CreateSqliteCommand())
+                using (SqliteDataAdapter oAdapter = new SqliteDataAdapter(cmd))
+                {
+                    return oAdapter.Fill(oDataSet, sTableName);
+                }
+            }
+            finally
+            {
+                if (bClosed)
+                {
+                    SelectCommand.pv_oConn.Close();
+                }
             }
         }
     }
