@@ -171,6 +171,26 @@ INSERT INTO TestLogIndex VALUES ('2014/01/10 10:00:00', 'セット1', 3, '復習
         }
 
         [Fact]
+        public void HistoryTreeReset_RemovesEveryEmptyBranch()
+        {
+            using (frmMain frm = ShowMainForm(ROWS))
+            {
+                var tv = Find<TreeView>(frm, "tvHistory");
+                TreeNode a = tv.Nodes.Add("a");
+                a.Nodes.Add("a1");
+                a.Nodes.Add("a2");
+                a.Nodes.Add("a3").Nodes.Add("x");
+                tv.Nodes.Add("b").Nodes.Add("b1");
+                tv.Nodes.Add("c").Nodes.Add("c1");
+                tv.Nodes.Add("d").Nodes.Add("d1").Nodes.Add("y");
+                typeof(frmMain).GetMethod("TreeViewReset", BindingFlags.NonPublic | BindingFlags.Instance).Invoke(frm, null);
+
+                Assert.Equal(new[] { "a/a3", "d/d1" }, tv.Nodes.Cast<TreeNode>().SelectMany(n => n.Nodes.Cast<TreeNode>().Select(n2 => n.Text + "/" + n2.Text)));
+                Assert.Equal(2, tv.Nodes.Count);
+            }
+        }
+
+        [Fact]
         public void HelpButton_ReportsMissingTipsFile()
         {
             using (frmMain frm = ShowMainForm(ROWS))

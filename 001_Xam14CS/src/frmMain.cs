@@ -309,11 +309,11 @@ namespace Xam14C_S
 
             try
             {
-                foreach (TreeNode currentNode in tvHistory.Nodes)
+                foreach (TreeNode currentNode in new System.Collections.ArrayList(tvHistory.Nodes))
                 {
                     node = currentNode;
                     num = 0;
-                    foreach (TreeNode currentNode2 in node.Nodes)
+                    foreach (TreeNode currentNode2 in new System.Collections.ArrayList(node.Nodes))
                     {
                         node2 = currentNode2;
                         num2 = 0;
@@ -323,9 +323,8 @@ namespace Xam14C_S
                         }
                         if (num2 == 0)
                         {
-                            // Removing a node while enumerating its parent's Nodes collection
-                            // alters that collection mid-loop. Any exception from this is reported
-                            // by the catch below.
+                            // The loops go over copies of the Nodes collections, so a removal
+                            // skips no node.
                             node2.Remove();
                         }
                         else
