@@ -41,7 +41,7 @@ namespace Xam14C_S
         //===================================================
         // グリッドの選択行
         //===================================================
-        private int GetSelectedLine_dbResult(ref clsDataGridEx grid)
+        private int GetSelectedLine_dbResult(clsDataGridEx grid)
         {
             return grid.CurrentRowIndex;
         }
@@ -670,11 +670,7 @@ namespace Xam14C_S
                 // CurrentCellによる影響を防ぐためフォーカスを移しておく
                 DelFocus();
 
-                // The grid goes through a local because a field cannot be passed by ref. It is
-                // written back in case the callee replaced it.
-                clsDataGridEx grid = dgResult;
-                index = GetSelectedLine_dbResult(ref grid);
-                dgResult = grid;
+                index = GetSelectedLine_dbResult(dgResult);
                 // The old row is unselected before the new index is computed, so exactly one row
                 // stays highlighted.
                 dgResult.UnSelect(index);
@@ -710,9 +706,7 @@ namespace Xam14C_S
                 // catch reports it.
                 oDataSet = (DataSet)dgResult.DataSource;
                 oDataTable = oDataSet.Tables[dgResult.DataMember];
-                clsDataGridEx grid = dgResult;
-                index = GetSelectedLine_dbResult(ref grid);
-                dgResult = grid;
+                index = GetSelectedLine_dbResult(dgResult);
                 dgResult.UnSelect(index);
                 // With zero rows this gives -1.
                 index = oDataTable.Rows.Count - 1;
@@ -741,9 +735,7 @@ namespace Xam14C_S
                 // CurrentCellによる影響を防ぐためフォーカスを移しておく
                 DelFocus();
 
-                clsDataGridEx grid = dgResult;
-                index = GetSelectedLine_dbResult(ref grid);
-                dgResult = grid;
+                index = GetSelectedLine_dbResult(dgResult);
                 dgResult.UnSelect(index);
                 // Clamped at 0, so Previous on the first row stays on the first row.
                 index = index - 1;
@@ -779,9 +771,7 @@ namespace Xam14C_S
 
                 oDataSet = (DataSet)dgResult.DataSource;
                 oDataTable = oDataSet.Tables[dgResult.DataMember];
-                clsDataGridEx grid = dgResult;
-                index = GetSelectedLine_dbResult(ref grid);
-                dgResult = grid;
+                index = GetSelectedLine_dbResult(dgResult);
                 dgResult.UnSelect(index);
                 index = index + 1;
                 // Clamped to the last row, so Next on the last row stays put. With zero rows it
@@ -1045,11 +1035,9 @@ namespace Xam14C_S
                 mdlCommon.MakeJokenWord(iCase, sFreeWord);
 
                 // 新SQL発行、検索結果件数を取得
-                clsDataGridEx grid = dgResult;
                 // The record count decides the return value. Zero shows a message and leaves the
                 // colour index unchanged.
-                index = mdlCommon.GetRecords(ref grid);
-                dgResult = grid;
+                index = mdlCommon.GetRecords(dgResult);
 
 
                 // 表示

@@ -152,7 +152,7 @@ namespace Xam14C_S
         //
         // 戻値：検索結果件数
         //===================================================
-        public static int GetRecords(ref clsDataGridEx grid)
+        public static int GetRecords(clsDataGridEx grid)
         {
             var oConn = new OleDbConnection(CreateDBConnStr());
             var oDataSet = new DataSet("DS_RESULT");
