@@ -250,8 +250,6 @@ namespace Xam14C_S
         /// </summary>
         private void GetAllNodes(TreeNode node, int iLebel, ref string[] sFullPath)
         {
-            TreeNode node2;
-            TreeNode node3;
             int index;
 
             try
@@ -259,13 +257,12 @@ namespace Xam14C_S
                 index = -1;
                 if (iLebel == 1)
                 {
-                    foreach (TreeNode currentNode in node.Nodes)
+                    foreach (TreeNode node2 in node.Nodes)
                     {
-                        node2 = currentNode;
                         index = index + 1;
                         // Grows the array by one per node while keeping earlier entries, so after
                         // three nodes it has length 3 with indexes 0 to 2.
-                        sFullPath = (string[])Utils.CopyArray(sFullPath, new string[(index + 1)]);
+                        sFullPath = (string[])Utils.CopyArray(sFullPath, new string[index + 1]);
                         sFullPath[index] = node2.FullPath;
                     }
                 }
@@ -274,14 +271,12 @@ namespace Xam14C_S
                 {
                     // Level 0 skips the children themselves and records only their children's
                     // paths.
-                    foreach (TreeNode currentNode2 in node.Nodes)
+                    foreach (TreeNode node2 in node.Nodes)
                     {
-                        node2 = currentNode2;
-                        foreach (TreeNode currentNode3 in node2.Nodes)
+                        foreach (TreeNode node3 in node2.Nodes)
                         {
-                            node3 = currentNode3;
                             index = index + 1;
-                            sFullPath = (string[])Utils.CopyArray(sFullPath, new string[(index + 1)]);
+                            sFullPath = (string[])Utils.CopyArray(sFullPath, new string[index + 1]);
                             sFullPath[index] = node3.FullPath;
                         }
                     }
@@ -302,26 +297,22 @@ namespace Xam14C_S
         /// </summary>
         private void TreeViewReset()
         {
-            int num;
-            int num2;
-            TreeNode node;
-            TreeNode node2;
+            int iKeptBranches;
+            int iChildren;
 
             try
             {
-                foreach (TreeNode currentNode in new System.Collections.ArrayList(tvHistory.Nodes))
+                foreach (TreeNode node in new System.Collections.ArrayList(tvHistory.Nodes))
                 {
-                    node = currentNode;
-                    num = 0;
-                    foreach (TreeNode currentNode2 in new System.Collections.ArrayList(node.Nodes))
+                    iKeptBranches = 0;
+                    foreach (TreeNode node2 in new System.Collections.ArrayList(node.Nodes))
                     {
-                        node2 = currentNode2;
-                        num2 = 0;
-                        foreach (TreeNode currentNode3 in node2.Nodes)
+                        iChildren = 0;
+                        foreach (TreeNode node3 in node2.Nodes)
                         {
-                            num2 = num2 + 1;
+                            iChildren = iChildren + 1;
                         }
-                        if (num2 == 0)
+                        if (iChildren == 0)
                         {
                             // The loops go over copies of the Nodes collections, so a removal
                             // skips no node.
@@ -329,13 +320,13 @@ namespace Xam14C_S
                         }
                         else
                         {
-                            num = num + 1;
+                            iKeptBranches = iKeptBranches + 1;
                         }
                     }
-                    // num counts only the second-level nodes that kept children, so a top-level
-                    // node whose branches were all empty goes even if it had nodes when the loop
-                    // started.
-                    if (num == 0)
+                    // iKeptBranches counts only the second-level nodes that kept children, so a
+                    // top-level node whose branches were all empty goes even if it had nodes when
+                    // the loop started.
+                    if (iKeptBranches == 0)
                     {
                         node.Remove();
                     }
