@@ -563,7 +563,7 @@ namespace Xam14C_S
                 string sArgs;
                 int index;
 
-                if (Interaction.MsgBox(Operators.ConcatenateObject(Operators.ConcatenateObject(Operators.ConcatenateObject(Interaction.IIf(Operators.CompareString(mdlCommon.pb_sBunruiMode, "old", false) == 0, "旧", "新"), "課程で検索するにはプログラムを一旦終了する必要があります。"), "\r\n"), "今すぐ終了してプログラムを再起動しますか？"), MsgBoxStyle.YesNo | MsgBoxStyle.Question | MsgBoxStyle.DefaultButton2, "確認") == MsgBoxResult.Yes)
+                if (Interaction.MsgBox((Operators.CompareString(mdlCommon.pb_sBunruiMode, "old", false) == 0 ? "旧" : "新") + "課程で検索するにはプログラムを一旦終了する必要があります。\r\n今すぐ終了してプログラムを再起動しますか？", MsgBoxStyle.YesNo | MsgBoxStyle.Question | MsgBoxStyle.DefaultButton2, "確認") == MsgBoxResult.Yes)
                 {
                     arrArgs = Environment.GetCommandLineArgs();
                     // REBOOT is always the first argument of the new process. Existing arguments
@@ -574,8 +574,7 @@ namespace Xam14C_S
                     // when there is at least one real argument.
                     if (0 < arrArgs.GetUpperBound(0))
                     {
-                        int loopTo = Information.UBound(arrArgs, 1);
-                        for (index = Information.LBound(arrArgs, 1) + 1; index <= loopTo; index = index + 1)
+                        for (index = Information.LBound(arrArgs, 1) + 1; index <= Information.UBound(arrArgs, 1); index = index + 1)
                         {
                             if (Operators.CompareString("REBOOT", Strings.Trim(arrArgs[index]), false) != 0)
                             {
@@ -614,8 +613,7 @@ namespace Xam14C_S
                 sArgs = "REBOOT";
                 if (0 < arrArgs.GetUpperBound(0))
                 {
-                    int loopTo1 = Information.UBound(arrArgs, 1);
-                    for (index = Information.LBound(arrArgs, 1) + 1; index <= loopTo1; index = index + 1)
+                    for (index = Information.LBound(arrArgs, 1) + 1; index <= Information.UBound(arrArgs, 1); index = index + 1)
                     {
                         if (Operators.CompareString("REBOOT", Strings.Trim(arrArgs[index]), false) != 0)
                         {
@@ -875,7 +873,7 @@ namespace Xam14C_S
 
                 mdlCommon.PlaySound("Click4.wav");
 
-                sFreeWord = (Strings.Trim(cboFreeWord.Text.Replace("　", " ")));
+                sFreeWord = Strings.Trim(cboFreeWord.Text.Replace("　", " "));
                 while (0 < Strings.InStr(sFreeWord, "  ", CompareMethod.Text))
                     sFreeWord = sFreeWord.Replace("  ", " ");
                 // Full-width quotes are normalised so the phrase test below recognises quoted
@@ -908,8 +906,7 @@ namespace Xam14C_S
                     if ((Operators.CompareString("\"", Strings.Left(sFreeWord, 1), false) == 0) & (Operators.CompareString("\"", Strings.Right(sFreeWord, 1), false) == 0))
                     {
                         sFreeWord = "";
-                        var loopTo = Information.UBound(arrKWord, 1);
-                        for (index = Information.LBound(arrKWord, 1); index <= loopTo; index = (index + 1))
+                        for (index = Information.LBound(arrKWord, 1); index <= Information.UBound(arrKWord, 1); index = index + 1)
                         {
                             sFreeWord = sFreeWord + arrKWord[index] + " ";
                         }
